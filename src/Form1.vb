@@ -53,7 +53,7 @@ Public Class Form1
     Private Sub AxWindowsMediaPlayer1_PlayStateChange(ByVal sender As System.Object, ByVal e As AxWMPLib._WMPOCXEvents_PlayStateChangeEvent) Handles AxWindowsMediaPlayer1.PlayStateChange
 
 
-        HScrollBar1.Maximum = AxWindowsMediaPlayer1.currentMedia.duration
+        HScrollBar1.Maximum = AxWindowsMediaPlayer1.currentMedia.duration + HScrollBar1.LargeChange - 1
 
 
         ' State 3 is playing and 8 is media ended. Pos keeps the index of the track that started,

@@ -131,7 +131,7 @@ Public Class Form1Tests
             WaitFor(Function() form.Controls("Label1").Text = "02:05.50")
             Assert.Equal("02:05.50", form.Controls("Label1").Text)
             Assert.Equal(126, bar.Value)
-            Assert.Equal(200, bar.Maximum)
+            Assert.Equal(200, bar.Maximum - bar.LargeChange + 1)
         End Using
     End Sub
 
